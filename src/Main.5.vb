@@ -1,0 +1,174 @@
+Option Compare Text
+
+Imports System.IO.StringReader
+Imports System.Management
+Imports System.IO.Ports
+Imports System.Resources
+Imports System.Linq
+Imports System.Xml.XPath
+
+Partial Public Class Main
+    Inherits System.Windows.Forms.Form
+
+#Region "Declarations"
+    'private Constants
+
+    'Constant for detected model number
+    ' Constant for detected model on the read operation
+    ' Constant for detected model on the write operation
+    'Array to store parameters before sending them to the controller
+    'Min speed in movfwd()
+
+    'private Declarations
+    'Actual parameter values (old values)
+    'New parameter values
+
+#End Region
+
+#Region "Methods"
+
+    ''' <summary>
+    ''' Do write operation to the controller
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub Escribir()
+        'Define local variables
+        Dim intOperationResult As Integer
+        ' Integers start at 0, so a skipped write or read counts as success when results are
+        ' checked.
+        Dim intOperationResult2 As Integer
+        Dim intOperationResult3 As Integer
+        Dim i As Integer
+
+        ' The wait form is updated and refreshed here because the serial calls below block the UI
+        ' thread, and it would not repaint otherwise.
+        Wait.Show()
+        'Display "wait" form
+        Wait.Update()
+        Wait.Refresh()
+        'Do a PRE-write read operation. 
+        'This will determine which is the connected model, check if data acquisition is ongoing and save current parameter values
+        intOperationResult3 = LeerParametros()
+        'Copy detected model for read process on a temporary constant. We will compare it after the write process with the detected model
+        iModeloDetectadoEscritura = iModeloDetectado
+        'Compare the model detected on the read operation with the model detected before writing. If they are different, indicate that currently adjusted parameters are from a different model
+        If (iModeloDetectadoLectura <> iModeloDetectadoEscritura) Then
+            ' A model change since the last read stops the write. No parameter is sent and error
+            ' 12 is reported instead.
+            intOperationResult3 = COMPortModelMismatch
+        Else
+            'Do write operations
+            'Set write structure to device
+            For i = 0 To 129
+                'Set the write structure: masked values are taken from the read structure,
+                'the others from the iParametersArray value
+                If KBSWriteStruct.GetMask(i) Then
+                    ' Masked indices keep the value just read from the controller, so the write
+                    ' does not change them.
+                    KBSWriteStruct.SetParameter(i, KBSReadStruct.GetParameter(i))
+                Else
+                    ' Unmasked indices take their value from iParametersArray, so it must hold at
+                    ' least 130 entries (0 to 129).
+                    KBSWriteStruct.SetParameter(i, iParametersArray(i))
+                End If
+            Next
+            'Set parameters to new calculated parameters
+            'Potencia máxima
+            KBSWriteStruct.SetParameter(14, PARMaxMotorCurrentNew)
+            'Regeneración
+            KBSWriteStruct.SetParameter(16, PARRegenNew)
+            'Aceleración
+            KBSWriteStruct.SetParameter(21, PARMaxThrottleRateNew)
+            'Velocidad maxima
+            KBSWriteStruct.SetParameter(34, PARMaxMotorSpeedNew)
+            'Set parameter 100 for the different models 
+            'XDD3 R2
+            If iModeloDetectadoEscritura = 2 Then
+                ' Parameter 100 is set only for models 2 and 3. Any other model keeps the value
+                ' copied in the loop above.
+                KBSWriteStruct.SetParameter(100, 100)
+                'PMC
+            ElseIf iModeloDetectadoEscritura = 3 Then
+                'Force PAR100 to 30 on PMC models
+                KBSWriteStruct.SetParameter(100, PARMaxMotorSpeedMin)
+            End If
+
+            ' write calculated model's array data to the device
+            intOperationResult = EscribirParametros()
+            'Perform a POST-write read, in order to verify that the data has been actually stored.
+            intOperationResult2 = LeerParametros()
+        End If
+        'Hide "wait" form
+        Wait.Hide()
+        'Close serial port
+        If spSerialPort.IsOpen Then spSerialPort.Close()
+        'If serial port actions have failed, show the operation which cause the failure
+        '12 indicates a mismatch on the reading of the pc parameters and the write operation
+        If intOperationResult <> 0 Or intOperationResult2 <> 0 Or intOperationResult3 <> 0 Then
+            ' Error precedence is the write result first, then the post-write read, then the
+            ' pre-write read or the model mismatch. On a mismatch the first two stay at their
+            ' default of 0, so code 12 is the one shown.
+            Dim intErrorCode As Integer = intOperationResult
+            If intErrorCode = 0 Then intErrorCode = intOperationResult2
+            If intErrorCode = 0 Then intErrorCode = intOperationResult3
+            MessageBox.Show(COMPortErrorDecode(intErrorCode))
+            ' The model label is cleared on any failure, so no model is shown for unverified
+            ' parameters.
+            ModelLabel.Text = ""
+        ElseIf intOperationResult = 0 And intOperationResult2 = 0 And intOperationResult3 = 0 Then
+            'All operations - read and write - have completed successfully
+            'Set TrackBar values
+            Dim ValueOutOfBounds As Boolean = False
+            '
+            If PARMaxMotorCurrent < 20 Or PARMaxMotorCurrent > 100 Then
+                'Limit power to values between 20 and 100
+                PARMaxMotorCurrent = 20
+                ' An out-of-range value is replaced by its lower bound before it is given to the
+                ' TrackBar. A TrackBar rejects a Value outside its Minimum and Maximum.
+                ValueOutOfBounds = True
+            End If
+            PowerTrackBar.Value = PARMaxMotorCurrent
+            PowerValueLabel.Text = Convert.ToString(PARMaxMotorCurrent) & " %"
+            '
+            If PARMaxThrottleRate < 10 Or PARMaxThrottleRate > 50 Then
+                'Limit max rate of throttle to values between 10 and 50
+                PARMaxThrottleRate = 10
+                ValueOutOfBounds = True
+            End If
+            EmbragueTrackBar.Value = PARMaxThrottleRate
+            ' The ramp is shown as half the raw value. Math.Round rounds halves to even, so 25
+            ' shows "12 %" and 15 shows "8 %".
+            RampValueLabel.Text = Convert.ToString(Math.Round(PARMaxThrottleRate / 2)) & " %"
+            '
+            If PARMaxMotorSpeed < PARMaxMotorSpeedMin Or PARMaxMotorSpeed > 100 Then
+                'Limit max speed to values between 30 and 100
+                PARMaxMotorSpeed = PARMaxMotorSpeedMin
+                ValueOutOfBounds = True
+            End If
+            VelocidadTrackBar.Value = PARMaxMotorSpeed
+            SpeedValueLabel.Text = Convert.ToString(PARMaxMotorSpeed) & " %"
+            '
+            If PARRegen < 0 Or PARRegen > 20 Then
+                'Limit regeneration to values between 0 and 20
+                PARRegen = 0
+                ' PARRegen is a Byte and cannot be negative, so only the upper limit of 20
+                ' applies.
+                ValueOutOfBounds = True
+            End If
+            RegeneracionTrackBar.Value = PARRegen
+            RegenValueLabel.Text = Convert.ToString(PARRegen) & " %"
+            'Message user
+            Select Case My.Settings.Languaje
+                ' Only these two language settings show a confirmation. Any other value shows no
+                ' message.
+                Case "es-ES"
+                    MessageBox.Show("Parámetros enviados con éxito. Reinicie el controlador para aplicar los cambios")
+                Case "en-EN"
+                    MessageBox.Show("Parameters successfully downloaded. Please switch power off and on to apply changes")
+            End Select
+        End If
+
+    End Sub
+#End Region
+
+End Class
