@@ -70,6 +70,7 @@ L0:
 
                 If iCheckSumResult = 1 Then
                     iSelector = iSelector + 1
+                    GoTo L0
                 Else
                     Return 6
                 End If
