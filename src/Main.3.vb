@@ -55,7 +55,7 @@ Partial Public Class Main
             If (iCheckSum = 1 And dato(0) = 17 And dato(1) = 3 And dato(2) = 1 And dato(3) = 4 And dato(4) = 1 And dato(5) = 26) Then
 
 
-                ' The accepted ranges for a loaded file are power 20 to 100, ramp 10 to 100, speed
+                ' The accepted ranges for a loaded file are power 20 to 100, ramp 10 to 50, speed
                 ' PARMaxMotorSpeedMin to 100 and regen 0 to 20.
                 If (dato(6) >= 20 And dato(6) <= 100) Then
                     PARMaxMotorCurrentNew = dato(6)
@@ -75,7 +75,7 @@ Partial Public Class Main
                     End Select
                 End If
 
-                If (dato(7) >= 10 And dato(7) <= 100) Then
+                If (dato(7) >= 10 And dato(7) <= 50) Then
                     PARMaxThrottleRateNew = dato(7)
                     EmbragueNuevoTrackBar.Value = PARMaxThrottleRateNew
                 Else

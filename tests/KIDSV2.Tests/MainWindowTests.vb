@@ -96,6 +96,9 @@ Public Class MainWindowTests
                      OpenFile(u, 17, 3, 1, 4, 1, 26, 10, 50, 50, 10)
                      Assert.Equal({"Power parameter out of range", "Parameters loaded successsfully"}, u.Messages.Skip(1))
                      Assert.Equal({"20 %", "25 %", "50 %", "10 %"}, NewSettings(u))
+                     OpenFile(u, 17, 3, 1, 4, 1, 26, 60, 60, 70, 5)
+                     Assert.Equal({"Ramp parameter out of range", "Parameters loaded successsfully"}, u.Messages.Skip(3))
+                     Assert.Equal({"60 %", "5 %", "70 %", "5 %"}, NewSettings(u))
                  End Sub)
     End Sub
 

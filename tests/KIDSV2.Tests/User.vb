@@ -126,12 +126,15 @@ Friend Class User
             Next
         End If
         For Each f As Form In fForms
-            If f.DialogResult <> DialogResult.None Then Continue For
-            If f.GetType().Name = "MessageBoxForm" Then
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None Then
                 Messages.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                 CType(f.AcceptButton, Button).PerformClick()
             ElseIf f.GetType().Name = "DialogForm" Then
-                f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+                ' A file dialog shows the same form again, with its last DialogResult and the name
+                ' that the program set, so it is answered until its name is the one typed.
+                Dim cbName As ComboBox = f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                If cbName.Text = FileName Then Continue For
+                cbName.Text = FileName
                 CType(f.AcceptButton, Button).PerformClick()
             End If
         Next
