@@ -8,7 +8,7 @@ coproc CONTROLLER { mono stubs/Controller/bin/Debug/net48/Controller.exe "$@"; }
 read -r line <&"${CONTROLLER[0]}"
 echo "$line"
 status=0
-LD_PRELOAD=$PWD/stubs/ptymodem/libptymodem.so mono src/bin/Debug/net48/KIDSV2.exe || status=$?
+PATH=$PWD/stubs/Browser/bin:$PATH LD_PRELOAD=$PWD/stubs/ptymodem/libptymodem.so mono src/bin/Debug/net48/KIDSV2.exe || status=$?
 eval "exec ${CONTROLLER[1]}>&-"
 wait "$CONTROLLER_PID"
 exit $status
