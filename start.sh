@@ -4,6 +4,9 @@
 set -e
 cd "$(dirname "$0")"
 make -s build > /dev/null
+# Mono's file dialogs open in the desktop folder (where their last folder is gone), which a bare
+# machine under Xvfb lacks.
+mkdir -p "$HOME/Desktop"
 coproc CONTROLLER { mono stubs/Controller/bin/Debug/net48/Controller.exe "$@"; }
 read -r line <&"${CONTROLLER[0]}"
 echo "$line"
