@@ -7,7 +7,9 @@
 ' Options: --model-digit C (5 is KIDS10, 7 is KIDS12), --power N, --model-byte N, --regen N,
 ' --ramp N, --speed N (memory offsets 14, 15, 16, 21 and 34), --vbat VOLTS, --status-length 19|16
 ' (the two status replies), --vid XXXX (USB vendor id of the cable, FTDI 0403 by default),
-' --silent (no answer at all), --bad-checksum (every answer with a wrong checksum).
+' --silent (no answer at all), --bad-checksum (every answer with a wrong checksum),
+' --reject-block SS (refuses the write block at offset SS: F3 01 01 with a good checksum, nothing
+' stored).
 Imports System.IO
 
 Module Controller
@@ -20,6 +22,7 @@ Module Controller
     Private Vid As String = "0403"
     Private Silent As Boolean
     Private BadChecksum As Boolean
+    Private RejectBlock As Integer = -1
 
     Sub Main(ByVal args As String())
         Memory(14) = 80
@@ -40,6 +43,7 @@ Module Controller
                 Case "--vid" : i += 1 : Vid = args(i)
                 Case "--silent" : Silent = True
                 Case "--bad-checksum" : BadChecksum = True
+                Case "--reject-block" : i += 1 : RejectBlock = CInt(args(i))
                 Case Else
                     Console.Error.WriteLine("Unknown option " & args(i))
                     Environment.Exit(2)
@@ -128,6 +132,7 @@ Module Controller
             Case &HF2
                 Return Block(&HF2, Memory.Skip(bFrame(2)).Take(bFrame(3)).ToArray())
             Case &HF3
+                If bFrame(2) = RejectBlock Then Return New Byte() {&HF3, 1, 1, 0}
                 Array.Copy(bFrame, 5, Memory, bFrame(2), 13)
                 Return New Byte() {&HF3, 1, 0, 0}
             Case Else
