@@ -52,10 +52,10 @@ Partial Public Class Main
         'Copy detected model for read process on a temporary constant. We will compare it after the write process with the detected model
         iModeloDetectadoEscritura = iModeloDetectado
         'Compare the model detected on the read operation with the model detected before writing. If they are different, indicate that currently adjusted parameters are from a different model
-        If (iModeloDetectadoLectura <> iModeloDetectadoEscritura) Then
-            ' A model change since the last read stops the write. No parameter is sent and error
-            ' 12 is reported instead.
-            intOperationResult3 = COMPortModelMismatch
+        If intOperationResult3 <> 0 Or (iModeloDetectadoLectura <> iModeloDetectadoEscritura) Then
+            ' A failed pre-write read or a model change since the last read stops the write. No
+            ' parameter is sent, and the read's error, or else error 12, is reported.
+            If intOperationResult3 = 0 Then intOperationResult3 = COMPortModelMismatch
         Else
             'Do write operations
             'Set write structure to device
@@ -106,8 +106,8 @@ Partial Public Class Main
         '12 indicates a mismatch on the reading of the pc parameters and the write operation
         If intOperationResult <> 0 Or intOperationResult2 <> 0 Or intOperationResult3 <> 0 Then
             ' Error precedence is the write result first, then the post-write read, then the
-            ' pre-write read or the model mismatch. On a mismatch the first two stay at their
-            ' default of 0, so code 12 is the one shown.
+            ' pre-write read or the model mismatch. When the write is stopped the first two stay
+            ' at their default of 0, so the pre-write read's code or 12 is the one shown.
             Dim intErrorCode As Integer = intOperationResult
             If intErrorCode = 0 Then intErrorCode = intOperationResult2
             If intErrorCode = 0 Then intErrorCode = intOperationResult3

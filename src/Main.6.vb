@@ -244,10 +244,14 @@ Partial Public Class Main
                     End While
 
                     Resultado = CheckSum(Buffer, NumBytes)
-                    ' Only the checksum of this reply is checked. Steps 2 to 10 also require the
-                    ' bytes 243, 1, 0, 244 and return 8 otherwise.
+                    ' As in steps 2 to 10, only the bytes 243, 1, 0, 244 acknowledge the block, and
+                    ' any other reply with a valid checksum returns 8.
                     If Resultado = 1 Then
-                        Paso += 1
+                        If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
+                            Paso += 1
+                        Else
+                            Return 8
+                        End If
                     Else
                         Return 6
                     End If

@@ -70,6 +70,24 @@ Public Class ControllerTests
     End Sub
 
     <Theory>
+    <InlineData("--vid 1A86", "Communication cable USB Serial Port ({port}) not supported|Communication ports not found")>
+    <InlineData("--model-digit 9 --model-byte 50", "Motor controller model not supported")>
+    <InlineData("--reject-block 0", "Serial port error")>
+    Public Sub SendStopsAtAFailedPreReadOrARefusedBlockWithItsMessage(ByVal options As String, ByVal messages As String)
+        User.Run(Sub(u)
+                     Using New Controller()
+                         u.Start()
+                     End Using
+                     Using c As New Controller(options.Split(" "c))
+                         u.Click("MAP1Label")
+                         u.Click("DownLoadLabel")
+                         messages = messages.Replace("{port}", c.Port)
+                     End Using
+                     Assert.Equal(messages.Split("|"c), u.Messages.Skip(1))
+                 End Sub)
+    End Sub
+
+    <Theory>
     <InlineData(40, 19, True)>
     <InlineData(50, 16, False)>
     Public Sub TheReadTellsTheBatteryVoltageAndWarnsWhenLow(ByVal volts As Integer, ByVal length As Integer, ByVal low As Boolean)
