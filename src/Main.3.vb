@@ -189,6 +189,7 @@ Partial Public Class Main
                 End Select
             End If
         Catch ex As Exception
+            FileClose(1)
             'Informa que la operación ha fallado.
             MessageBox.Show("Error")
             'Sale del procedimiento sin mostrar ningún cuadro de 

@@ -178,9 +178,9 @@ L0:
                         ' so the empty Catch below skips such entries.
                         sPnPName = moPnPEntity.Properties("Name").Value
                         Try
-                            ' The COM name (for example "COM3") is matched as a substring of the
-                            ' Plug and Play display name.
-                            If sPnPName.IndexOf(sCOMList(i)) <> -1 Then
+                            ' The COM name (for example "COM3") is matched in parentheses in the
+                            ' Plug and Play display name, so COM1 does not match "(COM10)".
+                            If sPnPName.IndexOf("(" & sCOMList(i) & ")") <> -1 Then
                                 ' A USB device whose DeviceID carries neither the Prolific nor the
                                 ' FTDI vendor ID is reported as unsupported and never tried.
                                 ' Non-USB ports are neither reported nor accepted.
@@ -364,7 +364,11 @@ L0:
                     End If
                     iBytesRead = spSerialPort.BytesToRead
                     ' The identification reply may be 18 or 19 bytes; only bytes 2 to 9 are kept.
+                    ' A count of 18 may be a 19-byte reply whose last byte is still on the way, so
+                    ' the count is taken again after a short wait.
                     If iBytesRead = 18 Or iBytesRead = 19 Then
+                        Sleep(10)
+                        iBytesRead = spSerialPort.BytesToRead
                         Try
 
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)

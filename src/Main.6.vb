@@ -49,7 +49,8 @@ Partial Public Class Main
                     Longitud = 3
 
                     ' Every Plug and Play device is listed so that each COM port name can be
-                    ' matched to the device whose Name contains it, and to that device's DeviceID.
+                    ' matched to the device whose Name holds it in parentheses, and to that
+                    ' device's DeviceID.
                     Buscador = New ManagementObjectSearcher("Select * from Win32_PnPEntity")
                     Dispositivos = Buscador.Get()
                     Puertos = SerialPort.GetPortNames()
@@ -70,7 +71,7 @@ Partial Public Class Main
                             ' any device whose DeviceID cannot be read.
                             Nombre = CStr(Dispositivo.Properties("Name").Value)
                             Try
-                                If Nombre.IndexOf(Puertos(i)) <> -1 Then
+                                If Nombre.IndexOf("(" & Puertos(i) & ")") <> -1 Then
                                     ' A USB device on this port whose DeviceID carries neither
                                     ' vendor string gets a warning and is not tried. The message
                                     ' appears only for the es-ES and en-EN settings; any other
@@ -830,10 +831,12 @@ Partial Public Class Main
         Me.MAP1Label.Visible = False
         Me.MAP2Label.Visible = False
         Me.MAP3Label.Visible = False
+        Me.UploadLabel.Visible = False
         Me.DownLoadLabel.Visible = False
         Me.OpenLabel.Visible = False
         Me.SaveLabel.Visible = False
         Me.Label1.Visible = False
+        Me.Label2.Visible = False
     End Sub
 
     ''' <summary>
