@@ -10,7 +10,7 @@ Partial Public Class Main
     Private Sub Abrir()
         ' Holds the 11 lines of a parameter file: six header values, four parameters and one check
         ' value.
-        Dim dato(COMPortSerialNotFound - 1) As Byte
+        Dim dato(10) As Byte
         Dim iCheckSum As Integer
 
         'Inicializar nombre de archivo
@@ -49,22 +49,22 @@ Partial Public Class Main
             End Try
 
             'Decodifico la trama y la guardo en las 4 variable Max Current, Regeneracion, Actel Rate y Velocidad
-            iCheckSum = CheckSum(dato, COMPortSerialNotFound)
+            iCheckSum = CheckSum(dato, 11)
             ' The file is accepted only when CheckSum over all 11 values returns 1 and the first
             ' six lines equal the fixed header 17, 3, 1, 4, 1, 26 that Guardar writes.
             If (iCheckSum = 1 And dato(0) = 17 And dato(1) = 3 And dato(2) = 1 And dato(3) = 4 And dato(4) = 1 And dato(5) = 26) Then
 
 
                 ' The accepted ranges for a loaded file are power 20 to 100, ramp 10 to 50, speed
-                ' PARMaxMotorSpeedMin to 100 and regen 0 to 20.
-                If (dato(6) >= 20 And dato(6) <= 100) Then
+                ' 30 to 100 and regen 0 to 20.
+                If (dato(6) >= PARMaxMotorCurrentMin And dato(6) <= PARMaxMotorCurrentMax) Then
                     PARMaxMotorCurrentNew = dato(6)
                     PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentNew
                 Else
                     ' On an out-of-range value only the slider falls back to its minimum, and
                     ' PARMaxMotorCurrentNew keeps what it held before. The other three parameters
                     ' behave the same way.
-                    PotenciaNuevaTRackBar.Value = 20
+                    PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentMin
                     ' With Option Compare Text this match ignores case. Any other Languaje value
                     ' shows no message at all.
                     Select Case My.Settings.Languaje
@@ -75,11 +75,11 @@ Partial Public Class Main
                     End Select
                 End If
 
-                If (dato(7) >= 10 And dato(7) <= 50) Then
+                If (dato(7) >= PARMaxThrottleRateMin And dato(7) <= PARMaxThrottleRateMax) Then
                     PARMaxThrottleRateNew = dato(7)
                     EmbragueNuevoTrackBar.Value = PARMaxThrottleRateNew
                 Else
-                    EmbragueNuevoTrackBar.Value = 10
+                    EmbragueNuevoTrackBar.Value = PARMaxThrottleRateMin
                     Select Case My.Settings.Languaje
                         Case "es-ES"
                             MessageBox.Show("Parámetro de rampa fuera de rango")
@@ -89,7 +89,7 @@ Partial Public Class Main
 
                 End If
 
-                If (dato(8) >= PARMaxMotorSpeedMin And dato(8) <= 100) Then
+                If (dato(8) >= PARMaxMotorSpeedMin And dato(8) <= PARMaxMotorSpeedMax) Then
                     PARMaxMotorSpeedNew = dato(8)
                     VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedNew
                 Else
@@ -102,11 +102,11 @@ Partial Public Class Main
                     End Select
                 End If
 
-                If (dato(9) >= 0 And dato(9) <= 20) Then
+                If (dato(9) >= PARRegenMin And dato(9) <= PARRegenMax) Then
                     PARRegenNew = dato(9)
                     RegeneracionNuevaTrackBar.Value = PARRegenNew
                 Else
-                    RegeneracionNuevaTrackBar.Value = 0
+                    RegeneracionNuevaTrackBar.Value = PARRegenMin
                     Select Case My.Settings.Languaje
                         Case "es-ES"
                             MessageBox.Show("Parámetro de regeneración fuera de rango")
@@ -251,8 +251,8 @@ Partial Public Class Main
 
             ' Out-of-range values are overwritten in the PAR fields themselves. CopyParameters and
             ' a later Guardar then see the clamped value, not the one the controller sent.
-            If (PARMaxMotorCurrent < 20 Or PARMaxMotorCurrent > 100) Then
-                PARMaxMotorCurrent = 20
+            If (PARMaxMotorCurrent < PARMaxMotorCurrentMin Or PARMaxMotorCurrent > PARMaxMotorCurrentMax) Then
+                PARMaxMotorCurrent = PARMaxMotorCurrentMin
                 bParamWarning = True
             End If
 
@@ -261,8 +261,8 @@ Partial Public Class Main
 
 
             ' The controller ramp is accepted from 10 to 50. Anything else falls back to 10.
-            If (PARMaxThrottleRate < 10 Or PARMaxThrottleRate > 50) Then
-                PARMaxThrottleRate = 10
+            If (PARMaxThrottleRate < PARMaxThrottleRateMin Or PARMaxThrottleRate > PARMaxThrottleRateMax) Then
+                PARMaxThrottleRate = PARMaxThrottleRateMin
                 bParamWarning = True
             End If
 
@@ -271,7 +271,7 @@ Partial Public Class Main
             ' shows "12 %" and 15 shows "8 %".
             RampValueLabel.Text = Convert.ToString(Math.Round(PARMaxThrottleRate / 2)) + " %"
 
-            If (PARMaxMotorSpeed < PARMaxMotorSpeedMin Or PARMaxMotorSpeed > 100) Then
+            If (PARMaxMotorSpeed < PARMaxMotorSpeedMin Or PARMaxMotorSpeed > PARMaxMotorSpeedMax) Then
                 PARMaxMotorSpeed = PARMaxMotorSpeedMin
                 bParamWarning = True
             End If
@@ -280,8 +280,8 @@ Partial Public Class Main
             SpeedValueLabel.Text = Convert.ToString(PARMaxMotorSpeed) + " %"
 
 
-            If (PARRegen < 0 Or PARRegen > 20) Then
-                PARRegen = 0
+            If (PARRegen < PARRegenMin Or PARRegen > PARRegenMax) Then
+                PARRegen = PARRegenMin
                 bParamWarning = True
             End If
 

@@ -31,7 +31,7 @@ L0:
             ' reply as step 0.
             Case 11
 
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bFrameBuffer(0) = &H11
                 bFrameBuffer(1) = 0
@@ -42,7 +42,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
                 bTmarReceptionOut = True
@@ -53,7 +53,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9 'time out error
+                        Return COMPortTimeOut 'time out error
                     End If
                     iBytesRead = spSerialPort.BytesToRead
                     If iBytesRead = 6 Then
@@ -62,7 +62,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -72,14 +72,14 @@ L0:
                     iSelector = iSelector + 1
                     GoTo L0
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
             ' The status reply comes in two lengths, with the battery byte in a different place in
             ' each.
             Case 12
 
-                Sleep(50)
+                Sleep(DelayTime)
 
 
                 bFrameBuffer(0) = &H33
@@ -91,11 +91,11 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
 
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bTmarReceptionOut = True
                 TimeOutTimer.Enabled = True
@@ -105,7 +105,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9 'time out error
+                        Return COMPortTimeOut 'time out error
                     End If
                     iBytesRead = spSerialPort.BytesToRead
                     If iBytesRead = 19 Or iBytesRead = 16 Then
@@ -115,7 +115,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -125,7 +125,7 @@ L0:
                         ' VB's / gives a Double, which is rounded to even when stored in an
                         ' Integer. A byte of 180 gives 45 - 1 = 44, while 186 gives 45.5, which
                         ' rounds to 46.
-                        LIVEPAR_VBAT = (bFrameBuffer(5) / 4) - 1
+                        LIVEPAR_VBAT = (bFrameBuffer(5) / LIVEPAR_SCALE) - 1
                     Else
                         ' The 19-byte reply carries the value in byte 3, plus one.
                         LIVEPAR_VBAT = bFrameBuffer(3) + 1
@@ -141,9 +141,9 @@ L0:
                                 MessageBox.Show("Battery voltage is low, it must be completely recharged as soon as possible")
                         End Select
                     End If
-                    Return 0
+                    Return COMPortOk
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
             Case 0
@@ -204,7 +204,7 @@ L0:
 
                 Next
                 If iAcceptedPorts = 0 Then
-                    Return 11 'serial port not found or USB to Serial port converter not found
+                    Return COMPortSerialNotFound 'serial port not found or USB to Serial port converter not found
                 End If
                 Dim iPortb As Integer = 0
                 For iPortb = 0 To iAcceptedPorts - 1
@@ -220,7 +220,7 @@ L0:
                         ' An open failure moves on to the next accepted port; only a failure on
                         ' the last one is reported, as 9.
                         If iPortb = iAcceptedPorts - 1 Then      'Check is the las COM port to flag the error
-                            Return 9 'time out error
+                            Return COMPortTimeOut 'time out error
                         Else
                             Continue For
                         End If
@@ -233,7 +233,7 @@ L0:
                         spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                     Catch ex As Exception
                         If iPortb = iAcceptedPorts - 1 Then      'Check is the las COM port to flag the error
-                            Return 9 'time out error
+                            Return COMPortTimeOut 'time out error
                         Else
                             Continue For
                         End If
@@ -252,7 +252,7 @@ L0:
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
                             If iPortb = iAcceptedPorts - 1 Then      'Check is the las COM port to flag the error
-                                Return 9 'timeOut ja no tenim comunicació -- ERROR hi hagut TimeOut
+                                Return COMPortTimeOut 'timeOut ja no tenim comunicació -- ERROR hi hagut TimeOut
                             Else
                                 Continue For
                             End If
@@ -269,7 +269,7 @@ L0:
                                 bTmarReceptionOut = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                Return 3  'errror reading -- Error llegint del port serie
+                                Return COMPortReadError  'errror reading -- Error llegint del port serie
                             End Try
                         End If
                     End While
@@ -280,13 +280,13 @@ L0:
                         iSelector = iSelector + 1
                         Goto L0
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
                 Next iPortb
             Case 1
                 ' Each later step pauses 50 ms before sending. The calling thread is blocked for
                 ' the whole read, including the polling loops.
-                Sleep(50)
+                Sleep(DelayTime)
                 bFrameBuffer(0) = &HF1
                 bFrameBuffer(1) = 0
                 bFrameBuffer(2) = &HF1
@@ -298,7 +298,7 @@ L0:
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
 
                 Catch ex As Exception
-                    Return 2 'error al enviar per port sèrie
+                    Return COMPortWriteError 'error al enviar per port sèrie
                 End Try
 
                 bTmarReceptionOut = True
@@ -309,7 +309,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9 'timeOut ja no tenim comunicació -- ERROR hi hagut TimeOut
+                        Return COMPortTimeOut 'timeOut ja no tenim comunicació -- ERROR hi hagut TimeOut
                     End If
                     iBytesRead = spSerialPort.BytesToRead
                     If iBytesRead = 3 Then
@@ -319,7 +319,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3  'errror reading -- Error llegint del port serie
+                            Return COMPortReadError  'errror reading -- Error llegint del port serie
                         End Try
                     End If
                 End While
@@ -331,13 +331,13 @@ L0:
                         iSelector = iSelector + 1
                         Goto L0
                     Else
-                        Return 8 'Resposta a F1H erroni
+                        Return COMPortError 'Resposta a F1H erroni
                     End If
 
-                Else : Return 6 'check sum error
+                Else : Return COMPortCheckSumError 'check sum error
                 End If
             Case 2
-                Sleep(50)
+                Sleep(DelayTime)
                 bFrameBuffer(0) = 250
                 bFrameBuffer(1) = 0
                 bFrameBuffer(2) = 250
@@ -347,10 +347,10 @@ L0:
             Try
                 spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
             Catch ex As Exception
-                Return 2
+                Return COMPortWriteError
             End Try
 
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bTmarReceptionOut = True
                 TimeOutTimer.Enabled = True
@@ -360,7 +360,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9 'time out error
+                        Return COMPortTimeOut 'time out error
                     End If
                     iBytesRead = spSerialPort.BytesToRead
                     ' The identification reply may be 18 or 19 bytes; only bytes 2 to 9 are kept.
@@ -375,7 +375,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -394,11 +394,11 @@ L0:
                 ' ComArray(6) is bFrameBuffer(8), compared with an ASCII digit: '5' selects model
                 ' 2 and '7' model 3. Anything else leaves model 1, which step 3 must resolve from
                 ' the stored parameters.
-                If ComArray(6) = Convert.ToByte("5"c) Then
+                If ComArray(6) = Convert.ToByte(KIDS10ID) Then
                     iModeloDetectado = 2
                     iSelector = iSelector + 1
                     Goto L0
-                ElseIf ComArray(6) = Convert.ToByte("7"c) Then
+                ElseIf ComArray(6) = Convert.ToByte(KIDS12ID) Then
                     iModeloDetectado = 3
                     iSelector = iSelector + 1
                     Goto L0
@@ -408,13 +408,13 @@ L0:
                     Goto L0
                 End If
             Else
-                Return 6
+                Return COMPortCheckSumError
             End If
 
 
 
             Case 3
-                Sleep(50)
+                Sleep(DelayTime)
 
                 ' Block read command: F2, 03, start address, 0x10, 00, then the low byte of the
                 ' sum of the first five bytes. Here F2+03+00+10+00 = 0x105, giving 0x05. Steps 4
@@ -432,7 +432,7 @@ L0:
             Try
                 spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
             Catch ex As Exception
-                Return 2
+                Return COMPortWriteError
             End Try
 
             bTmarReceptionOut = True
@@ -443,7 +443,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9 'time out error
+                        Return COMPortTimeOut 'time out error
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
@@ -456,7 +456,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -479,27 +479,27 @@ L0:
                     ' bFrameBuffer(16) is offset 0x0E (16 - 2) of the first block.
                     PARMaxMotorCurrent = bFrameBuffer(16)
 
-                    ' Model 1 is resolved by parameter offset 0x0F: 100 gives model 2 and
-                    ' PARMaxMotorSpeedMin (30) gives model 3. Any other value stops the read with
-                    ' 7. Models 2 and 3 found in step 2 skip this check.
+                    ' Model 1 is resolved by parameter offset 0x0F: a KIDS10 maximum battery
+                    ' current (100) gives model 2 and the KIDS12 one (30) gives model 3. Any other
+                    ' value stops the read with 7. Models 2 and 3 found in step 2 skip this check.
                     If iModeloDetectado = 1 Then
-                        If ((bFrameBuffer(17) = 100) Or (bFrameBuffer(17) = 100)) Then
+                        If ((bFrameBuffer(17) = KIDS10_15_MaxBatteryCurrent) Or (bFrameBuffer(17) = KIDS10_16_MaxBatteryCurrent)) Then
                             iModeloDetectado = 2
-                        ElseIf ((bFrameBuffer(17) = PARMaxMotorSpeedMin)) Then
+                        ElseIf ((bFrameBuffer(17) = KIDS12_16V1_MaxBatteryCurrent)) Then
                             iModeloDetectado = 3
                         Else
-                            Return 7
+                            Return COMPortInvalidController
                         End If
                     End If
 
                     iSelector = iSelector + 1
                     GoTo L0
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
             Case 4
-                Sleep(50)
+                Sleep(DelayTime)
 
 
                 bFrameBuffer(0) = &HF2
@@ -514,7 +514,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
                 bTmarReceptionOut = True
@@ -525,19 +525,19 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9 'TimeOut
+                        Return COMPortTimeOut 'TimeOut
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
 
-                    If iBytesRead = &H13 Then
+                    If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
 
                         Catch ex As Exception
-                            Return &H3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -561,11 +561,11 @@ L0:
                     iSelector = iSelector + 1
                     Goto L0
                 Else
-                    Return &H6
+                    Return COMPortCheckSumError
                 End If
 
             Case 5
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bFrameBuffer(0) = &HF2
                 bFrameBuffer(1) = 3
@@ -579,7 +579,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
                 bTmarReceptionOut = True
@@ -590,7 +590,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9
+                        Return COMPortTimeOut
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
@@ -601,7 +601,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -621,11 +621,11 @@ L0:
                     iSelector = iSelector + 1
                     Goto L0
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
             Case 6
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bFrameBuffer(0) = &HF2
                 bFrameBuffer(1) = 3
@@ -639,7 +639,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
                 bTmarReceptionOut = True
@@ -650,7 +650,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9
+                        Return COMPortTimeOut
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
@@ -661,7 +661,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -678,12 +678,12 @@ L0:
                     iSelector = iSelector + 1
                     Goto L0
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
 
             Case 7
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bFrameBuffer(0) = &HF2
                 bFrameBuffer(1) = 3
@@ -697,7 +697,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
                 bTmarReceptionOut = True
@@ -708,7 +708,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9
+                        Return COMPortTimeOut
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
@@ -719,7 +719,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -736,12 +736,12 @@ L0:
                     iSelector = iSelector + 1
                     Goto L0
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
 
             Case 8
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bFrameBuffer(0) = &HF2
                 bFrameBuffer(1) = 3
@@ -755,7 +755,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
                 bTmarReceptionOut = True
@@ -766,7 +766,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9
+                        Return COMPortTimeOut
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
@@ -777,7 +777,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -795,13 +795,13 @@ L0:
                     iSelector = iSelector + 1
                     Goto L0
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
 
 
             Case 9
-                Sleep(50)
+                Sleep(DelayTime)
 
                 bFrameBuffer(0) = &HF2
                 bFrameBuffer(1) = 3
@@ -815,7 +815,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
                 bTmarReceptionOut = True
@@ -826,7 +826,7 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9
+                        Return COMPortTimeOut
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
@@ -837,7 +837,7 @@ L0:
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
-                            Return 3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -858,12 +858,12 @@ L0:
                     iSelector = iSelector + 1
                     Goto L0
                 Else
-                    Return 6
+                    Return COMPortCheckSumError
                 End If
 
             Case 10
 
-                Sleep(50)
+                Sleep(DelayTime)
 
 
                 bFrameBuffer(0) = &HF2
@@ -878,7 +878,7 @@ L0:
                 Try
                     spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
                 Catch ex As Exception
-                    Return 2
+                    Return COMPortWriteError
                 End Try
 
 
@@ -890,19 +890,19 @@ L0:
                     If _bTimeOut Then
                         _bTimeOut = False
                         TimeOutTimer.Enabled = False
-                        Return 9 'TimeOut
+                        Return COMPortTimeOut 'TimeOut
                     End If
 
                     iBytesRead = spSerialPort.BytesToRead
 
-                    If iBytesRead = &H13 Then
+                    If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
                             bTmarReceptionOut = False
                             TimeOutTimer.Enabled = False
 
                         Catch ex As Exception
-                            Return &H3
+                            Return COMPortReadError
                         End Try
                     End If
                 End While
@@ -921,12 +921,12 @@ L0:
                     iSelector = iSelector + 1
                     Goto L0
                 Else
-                    Return &H6
+                    Return COMPortCheckSumError
                 End If
 
             Case Else
                 ' Reached only for a step number outside 0 to 12.
-                Return 1
+                Return COMPortCaseElse
 
         End Select
 

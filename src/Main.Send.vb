@@ -59,7 +59,7 @@ Partial Public Class Main
         Else
             'Do write operations
             'Set write structure to device
-            For i = 0 To 129
+            For i = 0 To iParameters - 1
                 'Set the write structure: masked values are taken from the read structure,
                 'the others from the iParametersArray value
                 If KBSWriteStruct.GetMask(i) Then
@@ -86,11 +86,11 @@ Partial Public Class Main
             If iModeloDetectadoEscritura = 2 Then
                 ' Parameter 100 is set only for models 2 and 3. Any other model keeps the value
                 ' copied in the loop above.
-                KBSWriteStruct.SetParameter(100, 100)
+                KBSWriteStruct.SetParameter(100, KIDS10_16_MaxBatteryCurrent)
                 'PMC
             ElseIf iModeloDetectadoEscritura = 3 Then
                 'Force PAR100 to 30 on PMC models
-                KBSWriteStruct.SetParameter(100, PARMaxMotorSpeedMin)
+                KBSWriteStruct.SetParameter(100, KIDS12_16V1_MaxBatteryCurrent)
             End If
 
             ' write calculated model's array data to the device
@@ -120,9 +120,9 @@ Partial Public Class Main
             'Set TrackBar values
             Dim ValueOutOfBounds As Boolean = False
             '
-            If PARMaxMotorCurrent < 20 Or PARMaxMotorCurrent > 100 Then
+            If PARMaxMotorCurrent < PARMaxMotorCurrentMin Or PARMaxMotorCurrent > PARMaxMotorCurrentMax Then
                 'Limit power to values between 20 and 100
-                PARMaxMotorCurrent = 20
+                PARMaxMotorCurrent = PARMaxMotorCurrentMin
                 ' An out-of-range value is replaced by its lower bound before it is given to the
                 ' TrackBar. A TrackBar rejects a Value outside its Minimum and Maximum.
                 ValueOutOfBounds = True
@@ -130,9 +130,9 @@ Partial Public Class Main
             PowerTrackBar.Value = PARMaxMotorCurrent
             PowerValueLabel.Text = Convert.ToString(PARMaxMotorCurrent) & " %"
             '
-            If PARMaxThrottleRate < 10 Or PARMaxThrottleRate > 50 Then
+            If PARMaxThrottleRate < PARMaxThrottleRateMin Or PARMaxThrottleRate > PARMaxThrottleRateMax Then
                 'Limit max rate of throttle to values between 10 and 50
-                PARMaxThrottleRate = 10
+                PARMaxThrottleRate = PARMaxThrottleRateMin
                 ValueOutOfBounds = True
             End If
             EmbragueTrackBar.Value = PARMaxThrottleRate
@@ -140,7 +140,7 @@ Partial Public Class Main
             ' shows "12 %" and 15 shows "8 %".
             RampValueLabel.Text = Convert.ToString(Math.Round(PARMaxThrottleRate / 2)) & " %"
             '
-            If PARMaxMotorSpeed < PARMaxMotorSpeedMin Or PARMaxMotorSpeed > 100 Then
+            If PARMaxMotorSpeed < PARMaxMotorSpeedMin Or PARMaxMotorSpeed > PARMaxMotorSpeedMax Then
                 'Limit max speed to values between 30 and 100
                 PARMaxMotorSpeed = PARMaxMotorSpeedMin
                 ValueOutOfBounds = True
@@ -148,9 +148,9 @@ Partial Public Class Main
             VelocidadTrackBar.Value = PARMaxMotorSpeed
             SpeedValueLabel.Text = Convert.ToString(PARMaxMotorSpeed) & " %"
             '
-            If PARRegen < 0 Or PARRegen > 20 Then
+            If PARRegen < PARRegenMin Or PARRegen > PARRegenMax Then
                 'Limit regeneration to values between 0 and 20
-                PARRegen = 0
+                PARRegen = PARRegenMin
                 ' PARRegen is a Byte and cannot be negative, so only the upper limit of 20
                 ' applies.
                 ValueOutOfBounds = True

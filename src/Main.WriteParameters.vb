@@ -39,7 +39,7 @@ Partial Public Class Main
             Select Case Paso
                 Case 0
                     ' Pauses 50 ms on the calling thread before every frame.
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     ' Handshake frame. In the fixed frames the last byte is the sum of the ones
                     ' before it: 241 + 0 = 241 here, 243 + 1 + 0 = 244 in the block
                     ' acknowledgement, and 244 + 0 = 244 in the closing frame.
@@ -115,7 +115,7 @@ Partial Public Class Main
                             If i <> NumPuertos - 1 Then
                                 Continue For
                             End If
-                            EscribirParametros = 9
+                            EscribirParametros = COMPortTimeOut
                             Exit Function
                         End Try
 
@@ -127,7 +127,7 @@ Partial Public Class Main
                             spSerialPort.DiscardInBuffer()
                             spSerialPort.Write(Buffer, 0, Longitud)
                         Catch ex As Exception
-                            EscribirParametros = 2
+                            EscribirParametros = COMPortWriteError
                             Exit Function
                         End Try
 
@@ -148,7 +148,7 @@ Partial Public Class Main
                                 If i <> NumPuertos - 1 Then
                                     Continue For
                                 End If
-                                Return 9
+                                Return COMPortTimeOut
                             End If
                             NumBytes = spSerialPort.BytesToRead
                             If NumBytes = 3 Then
@@ -157,7 +157,7 @@ Partial Public Class Main
                                     Esperando = False
                                     TimeOutTimer.Enabled = False
                                 Catch ex As Exception
-                                    EscribirParametros = 3
+                                    EscribirParametros = COMPortReadError
                                     Exit Function
                                 End Try
                             End If
@@ -178,19 +178,19 @@ Partial Public Class Main
                                 Continue Do
                             End If
                             If i = NumPuertos - 1 Then
-                                Return 9
+                                Return COMPortTimeOut
                             End If
                         Else
                             ' A reply with a bad checksum ends the whole search with 6, even when
                             ' more candidate ports remain. A reply with a valid checksum but other
                             ' bytes moves on to the next port instead.
-                            Return 6
+                            Return COMPortCheckSumError
                         End If
                     Next
                     Exit Function
 
                 Case 1
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     ' Parameter frame of 19 bytes: 243, 16, start offset, count, 0, thirteen
                     ' parameter bytes, checksum. The start offset equals Indice at each step: 0
                     ' here, then 13, 26 and so on up to 117 in step 10 (9 × 13).
@@ -214,7 +214,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -227,7 +227,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         ' Block replies are 4 bytes. As in the handshake, only an exact count of 4
@@ -238,7 +238,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -251,14 +251,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 2
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 13
@@ -274,7 +274,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -285,7 +285,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -294,7 +294,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -307,14 +307,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 3
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 26
@@ -330,7 +330,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -341,7 +341,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -350,7 +350,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -361,14 +361,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 4
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 39
@@ -384,7 +384,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -395,7 +395,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -404,7 +404,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -415,14 +415,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 5
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 52
@@ -438,7 +438,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -449,7 +449,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -458,7 +458,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -469,14 +469,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 6
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 65
@@ -492,7 +492,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -503,7 +503,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -512,7 +512,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -523,14 +523,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 7
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 78
@@ -546,7 +546,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -557,7 +557,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -566,7 +566,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -577,14 +577,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 8
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 91
@@ -600,7 +600,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -611,7 +611,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -620,7 +620,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -631,14 +631,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 9
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 104
@@ -654,7 +654,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -665,7 +665,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -674,7 +674,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -685,14 +685,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 10
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     Buffer(0) = 243
                     Buffer(1) = 16
                     Buffer(2) = 117
@@ -710,7 +710,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -721,7 +721,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 4 Then
@@ -730,7 +730,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -741,14 +741,14 @@ Partial Public Class Main
                         If Buffer(0) = 243 And Buffer(1) = 1 And Buffer(2) = 0 And Buffer(3) = 244 Then
                             Paso += 1
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case 11
-                    Threading.Thread.Sleep(50)
+                    Threading.Thread.Sleep(DelayTime)
                     ' Closing frame. Success (0) needs the same 244, 0, 244 echoed back.
                     Buffer(0) = 244
                     Buffer(1) = 0
@@ -758,7 +758,7 @@ Partial Public Class Main
                     Try
                         spSerialPort.Write(Buffer, 0, Longitud)
                     Catch ex As Exception
-                        EscribirParametros = 2
+                        EscribirParametros = COMPortWriteError
                         Exit Function
                     End Try
 
@@ -769,7 +769,7 @@ Partial Public Class Main
                         If _bTimeOut Then
                             _bTimeOut = False
                             TimeOutTimer.Enabled = False
-                            Return 9
+                            Return COMPortTimeOut
                         End If
                         NumBytes = spSerialPort.BytesToRead
                         If NumBytes = 3 Then
@@ -778,7 +778,7 @@ Partial Public Class Main
                                 Esperando = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
-                                EscribirParametros = 3
+                                EscribirParametros = COMPortReadError
                                 Exit Function
                             End Try
                         End If
@@ -787,18 +787,18 @@ Partial Public Class Main
                     Resultado = CheckSum(Buffer, NumBytes)
                     If Resultado = 1 Then
                         If Buffer(0) = 244 And Buffer(1) = 0 And Buffer(2) = 244 Then
-                            Return 0
+                            Return COMPortOk
                         Else
-                            Return 8
+                            Return COMPortError
                         End If
                     Else
-                        Return 6
+                        Return COMPortCheckSumError
                     End If
 
                 Case Else
                     ' Reached only if Paso leaves the range 0 to 11. Step 11 returns on every
                     ' path, so the sequence never gets this far.
-                    Return 1
+                    Return COMPortCaseElse
             End Select
         Loop
     End Function

@@ -277,21 +277,21 @@ Partial Public Class Main
     ''' </summary>
     Private Function COMPortErrorDecode(ByVal ErrorCode As Integer) As String
         Select Case ErrorCode
-            Case 5 '"Please select valid port"
+            Case COMPortInvalid '"Please select valid port"
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "Seleccione un puerto válido"
                     Case "en-EN"
                         Return "Please select valid port"
                 End Select
-            Case 4 'Can not open selected port. Please check serial port configuration and hardware
+            Case COMPortOpenError 'Can not open selected port. Please check serial port configuration and hardware
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "No se puede abrir el puerto seleccionado. Compruebe la configuración de puerto y el hardware"
                     Case "en-EN"
                         Return "Can not open selected port. Please check serial port configuration and hardware"
                 End Select
-            Case 9
+            Case COMPortTimeOut
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "La controladora no respondió. Compruebe el cableado, la alimentación, y que el puerto seleccionado es el correcto"
@@ -299,7 +299,7 @@ Partial Public Class Main
                         Return "No controller response. Please check wiring and power and com. port"
                 End Select
 
-            Case 7
+            Case COMPortInvalidController
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "Modelo de controladora de motor no compatible"
@@ -307,7 +307,7 @@ Partial Public Class Main
                         Return "Motor controller model not supported"
                 End Select
 
-            Case 2
+            Case COMPortWriteError
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "Error en la escritura de parámetros"
@@ -315,7 +315,7 @@ Partial Public Class Main
                         Return "Write error"
                 End Select
 
-            Case 3
+            Case COMPortReadError
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "Error en la lectura de parámetros"
@@ -323,7 +323,7 @@ Partial Public Class Main
                         Return "Read error"
                 End Select
 
-            Case 6
+            Case COMPortCheckSumError
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "Error de CRC"
@@ -331,7 +331,7 @@ Partial Public Class Main
                         Return "CRC error"
                 End Select
 
-            Case 8
+            Case COMPortError
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "Error en el puerto de comunicaciones"
@@ -339,7 +339,7 @@ Partial Public Class Main
                         Return "Serial port error"
                 End Select
 
-            Case 11
+            Case COMPortSerialNotFound
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "No se han encontrado puertos de comunicaciones disponibles"
@@ -347,7 +347,7 @@ Partial Public Class Main
                         Return "Communication ports not found"
                 End Select
 
-            Case 12
+            Case COMPortModelMismatch
                 Select Case My.Settings.Languaje
                     Case "es-ES"
                         Return "Modelo de controladora inesperado"
