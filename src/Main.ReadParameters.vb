@@ -19,7 +19,6 @@ Partial Public Class Main
         Dim iBytesRead As Integer
         Dim iNumBytesOutput As Integer
         Dim bTmarReceptionOut As Boolean
-        Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
         Dim iSelector As Integer = 0
         ' 33 bytes, more than the longest reply (19 bytes) read into it.
         Dim bFrameBuffer As Byte() = New Byte(32) {}
@@ -952,17 +951,15 @@ L0:
 
         Dim iCounter As Integer
         Dim iCheckSumResult As Integer
-        Dim iStartCounter As Integer
         iCheckSumResult = 0
-        iStartCounter = 0
-        For iCounter = iStartCounter To iByteCount - 2
-            iCheckSumResult = iCheckSumResult + System.Convert.ToInt32(data(iCounter))
+        For iCounter = 0 To iByteCount - 2
+            iCheckSumResult = iCheckSumResult + data(iCounter)
         Next iCounter
-        iCheckSumResult = iCheckSumResult And (&HFF)
-        If iCheckSumResult = System.Convert.ToInt32(data(iByteCount - 1)) Then
-            Return (1)
+        iCheckSumResult = iCheckSumResult And &HFF
+        If iCheckSumResult = data(iByteCount - 1) Then
+            Return 1
         Else
-            Return (2)
+            Return 2
         End If
     End Function
 
@@ -974,13 +971,11 @@ L0:
 
         Dim iCounter As Integer
         Dim iCheckSumResult As Integer
-        Dim iStartCounter As Integer
         iCheckSumResult = 0
-        iStartCounter = 0
-        For iCounter = iStartCounter To iByteCount - 1
-            iCheckSumResult = iCheckSumResult + System.Convert.ToInt32(data(iCounter))
+        For iCounter = 0 To iByteCount - 1
+            iCheckSumResult = iCheckSumResult + data(iCounter)
         Next iCounter
-        iCheckSumResult = iCheckSumResult And (&HFF)
+        iCheckSumResult = iCheckSumResult And &HFF
 
         Return Convert.ToByte(iCheckSumResult)
 

@@ -852,30 +852,22 @@ Partial Public Class Main
     End Sub
 
     Private Sub HelpGeneral()
-        ' Reads the same "Languaje" setting as My.Settings.Languaje, so the key must keep this
-        ' spelling. Only es-ES and en-EN set a text; any other value leaves the previous help text
-        ' showing.
-        Dim Idioma As String = My.Settings.Item("Languaje")
-
-        Select Case Idioma
+        ' Only es-ES and en-EN set a text; any other value leaves the previous help text showing.
+        Select Case My.Settings.Languaje
             Case "es-ES" : Me.HelpTextBox.Text = "Mueva el ratón sobre los controles para obtener ayuda"
             Case "en-EN" : Me.HelpTextBox.Text = "Move mouse over controls to get help"
         End Select
     End Sub
 
     Private Sub HelpPotencia()
-        Dim Idioma As String = My.Settings.Item("Languaje")
-
-        Select Case Idioma
+        Select Case My.Settings.Languaje
             Case "es-ES" : Me.HelpTextBox.Text = "Potencia desarrollad por el motor. Incremente el valor para obtener más potencia"
             Case "en-EN" : Me.HelpTextBox.Text = "Power developed by the motor. Increase the value to get more power."
         End Select
     End Sub
 
     Private Sub HelpRampa()
-        Dim Idioma As String = My.Settings.Item("Languaje")
-
-        Select Case Idioma
+        Select Case My.Settings.Languaje
             Case "es-ES" : Me.HelpTextBox.Text = "Velocidad de respuesta del acelerador. Mueva el selector hacia la derecha para una respuesta más lenta"
             Case "en-EN" : Me.HelpTextBox.Text = "Throttle Up/Down rate. Move the slider to the right to get a slower response"
         End Select

@@ -19,9 +19,7 @@ Partial Public Class Main
     ''' HelpTextBox unchanged.
     ''' </summary>
     Private Sub HelpSpeed()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Velocidad máxima del vehículo. Incrementar el valor permitira al motor alcanzar velocidades mayores"
             Case "en-EN"
@@ -29,9 +27,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpRegen()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Valor de regeneración, consante. Deslice el selector hacia la derecha para aumentar la regeneración y la fuerza de frenado"
             Case "en-EN"
@@ -39,9 +35,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpMap1()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Grupo de parámetros por defecto 1"
             Case "en-EN"
@@ -49,9 +43,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpMap2()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Grupo de parámetros por defecto 2"
             Case "en-EN"
@@ -59,9 +51,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpMap3()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Grupo de parámetros por defecto 3"
             Case "en-EN"
@@ -69,9 +59,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpDownload()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Enviar nuevo grupo de parámetros al controlador"
             Case "en-EN"
@@ -79,9 +67,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpUpload()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Leer parámetros del controlador"
             Case "en-EN"
@@ -89,9 +75,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpSave()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Guardar parámetros actuales en archivo"
             Case "en-EN"
@@ -99,9 +83,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpOpen()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Leer parámetros desde archivo"
             Case "en-EN"
@@ -109,9 +91,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpExit()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Salir de la aplicación"
             Case "en-EN"
@@ -119,9 +99,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpBack()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Reiniciar aplicación"
             Case "en-EN"
@@ -129,9 +107,7 @@ Partial Public Class Main
         End Select
     End Sub
     Private Sub HelpWebSite()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 HelpTextBox.Text = "Visítenos en www.vendor-site.example"
             Case "en-EN"
@@ -660,9 +636,7 @@ Partial Public Class Main
     ''' unrecognized language the labels keep their current text, but HelpGeneral still runs.
     ''' </summary>
     Private Sub Translate()
-        Dim data As String
-        data = My.Settings.Languaje
-        Select Case data
+        Select Case My.Settings.Languaje
             Case "es-ES"
                 PowerLabel.Text = "Potencia"
                 PotenciaNuevaLabel.Text = "Potencia"
