@@ -41,13 +41,13 @@ Partial Class Main
         Me.NewSpeedValueLabel = New System.Windows.Forms.Label()
         Me.VelocidadNuevaLabel = New System.Windows.Forms.Label()
         Me.NewRampValueLabel = New System.Windows.Forms.Label()
-        Me.EmbraueNuevoLabel = New System.Windows.Forms.Label()
+        Me.EmbragueNuevoLabel = New System.Windows.Forms.Label()
         Me.NewPowerValueLabel = New System.Windows.Forms.Label()
         Me.PotenciaNuevaLabel = New System.Windows.Forms.Label()
         Me.RegeneracionNuevaTrackBar = New System.Windows.Forms.TrackBar()
-        Me.VelocidadNuevaTrackBAr = New System.Windows.Forms.TrackBar()
+        Me.VelocidadNuevaTrackBar = New System.Windows.Forms.TrackBar()
         Me.EmbragueNuevoTrackBar = New System.Windows.Forms.TrackBar()
-        Me.PotenciaNuevaTRackBar = New System.Windows.Forms.TrackBar()
+        Me.PotenciaNuevaTrackBar = New System.Windows.Forms.TrackBar()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
         Me.EnglishLabel = New System.Windows.Forms.Label()
@@ -61,9 +61,9 @@ Partial Class Main
         CType(Me.PowerTrackBar, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ParametrosNuevosGroupBox.SuspendLayout()
         CType(Me.RegeneracionNuevaTrackBar, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.VelocidadNuevaTrackBAr, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.VelocidadNuevaTrackBar, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.EmbragueNuevoTrackBar, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PotenciaNuevaTRackBar, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.PotenciaNuevaTrackBar, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'Label1
@@ -419,13 +419,13 @@ Partial Class Main
         Me.ParametrosNuevosGroupBox.Controls.Add(Me.NewSpeedValueLabel)
         Me.ParametrosNuevosGroupBox.Controls.Add(Me.VelocidadNuevaLabel)
         Me.ParametrosNuevosGroupBox.Controls.Add(Me.NewRampValueLabel)
-        Me.ParametrosNuevosGroupBox.Controls.Add(Me.EmbraueNuevoLabel)
+        Me.ParametrosNuevosGroupBox.Controls.Add(Me.EmbragueNuevoLabel)
         Me.ParametrosNuevosGroupBox.Controls.Add(Me.NewPowerValueLabel)
         Me.ParametrosNuevosGroupBox.Controls.Add(Me.PotenciaNuevaLabel)
         Me.ParametrosNuevosGroupBox.Controls.Add(Me.RegeneracionNuevaTrackBar)
-        Me.ParametrosNuevosGroupBox.Controls.Add(Me.VelocidadNuevaTrackBAr)
+        Me.ParametrosNuevosGroupBox.Controls.Add(Me.VelocidadNuevaTrackBar)
         Me.ParametrosNuevosGroupBox.Controls.Add(Me.EmbragueNuevoTrackBar)
-        Me.ParametrosNuevosGroupBox.Controls.Add(Me.PotenciaNuevaTRackBar)
+        Me.ParametrosNuevosGroupBox.Controls.Add(Me.PotenciaNuevaTrackBar)
         Me.ParametrosNuevosGroupBox.Font = New System.Drawing.Font("Arial", 15.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ParametrosNuevosGroupBox.ForeColor = System.Drawing.Color.White
         Me.ParametrosNuevosGroupBox.Location = New System.Drawing.Point(522, 278)
@@ -483,15 +483,15 @@ Partial Class Main
         Me.NewRampValueLabel.TabIndex = 2
         Me.NewRampValueLabel.Text = "Err"
         '
-        'EmbraueNuevoLabel
+        'EmbragueNuevoLabel
         '
-        Me.EmbraueNuevoLabel.Font = New System.Drawing.Font("Arial", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.EmbraueNuevoLabel.Location = New System.Drawing.Point(4, 73)
-        Me.EmbraueNuevoLabel.Name = "EmbraueNuevoLabel"
-        Me.EmbraueNuevoLabel.Size = New System.Drawing.Size(107, 64)
-        Me.EmbraueNuevoLabel.TabIndex = 1
-        Me.EmbraueNuevoLabel.Text = "Throttle response"
-        Me.EmbraueNuevoLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.EmbragueNuevoLabel.Font = New System.Drawing.Font("Arial", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.EmbragueNuevoLabel.Location = New System.Drawing.Point(4, 73)
+        Me.EmbragueNuevoLabel.Name = "EmbragueNuevoLabel"
+        Me.EmbragueNuevoLabel.Size = New System.Drawing.Size(107, 64)
+        Me.EmbragueNuevoLabel.TabIndex = 1
+        Me.EmbragueNuevoLabel.Text = "Throttle response"
+        Me.EmbragueNuevoLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'NewPowerValueLabel
         '
@@ -520,16 +520,16 @@ Partial Class Main
         Me.RegeneracionNuevaTrackBar.Size = New System.Drawing.Size(271, 45)
         Me.RegeneracionNuevaTrackBar.TabIndex = 0
         '
-        'VelocidadNuevaTrackBAr
+        'VelocidadNuevaTrackBar
         '
-        Me.VelocidadNuevaTrackBAr.BackColor = System.Drawing.Color.White
-        Me.VelocidadNuevaTrackBAr.Location = New System.Drawing.Point(114, 135)
-        Me.VelocidadNuevaTrackBAr.Maximum = 100
-        Me.VelocidadNuevaTrackBAr.Minimum = PARMaxMotorSpeedMin
-        Me.VelocidadNuevaTrackBAr.Name = "VelocidadNuevaTrackBAr"
-        Me.VelocidadNuevaTrackBAr.Size = New System.Drawing.Size(271, 45)
-        Me.VelocidadNuevaTrackBAr.TabIndex = 0
-        Me.VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedMin
+        Me.VelocidadNuevaTrackBar.BackColor = System.Drawing.Color.White
+        Me.VelocidadNuevaTrackBar.Location = New System.Drawing.Point(114, 135)
+        Me.VelocidadNuevaTrackBar.Maximum = 100
+        Me.VelocidadNuevaTrackBar.Minimum = PARMaxMotorSpeedMin
+        Me.VelocidadNuevaTrackBar.Name = "VelocidadNuevaTrackBar"
+        Me.VelocidadNuevaTrackBar.Size = New System.Drawing.Size(271, 45)
+        Me.VelocidadNuevaTrackBar.TabIndex = 0
+        Me.VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedMin
         '
         'EmbragueNuevoTrackBar
         '
@@ -541,15 +541,15 @@ Partial Class Main
         Me.EmbragueNuevoTrackBar.TabIndex = 0
         Me.EmbragueNuevoTrackBar.Value = 10
         '
-        'PotenciaNuevaTRackBar
+        'PotenciaNuevaTrackBar
         '
-        Me.PotenciaNuevaTRackBar.Location = New System.Drawing.Point(114, 33)
-        Me.PotenciaNuevaTRackBar.Maximum = 100
-        Me.PotenciaNuevaTRackBar.Minimum = 20
-        Me.PotenciaNuevaTRackBar.Name = "PotenciaNuevaTRackBar"
-        Me.PotenciaNuevaTRackBar.Size = New System.Drawing.Size(271, 45)
-        Me.PotenciaNuevaTRackBar.TabIndex = 0
-        Me.PotenciaNuevaTRackBar.Value = 20
+        Me.PotenciaNuevaTrackBar.Location = New System.Drawing.Point(114, 33)
+        Me.PotenciaNuevaTrackBar.Maximum = 100
+        Me.PotenciaNuevaTrackBar.Minimum = 20
+        Me.PotenciaNuevaTrackBar.Name = "PotenciaNuevaTrackBar"
+        Me.PotenciaNuevaTrackBar.Size = New System.Drawing.Size(271, 45)
+        Me.PotenciaNuevaTrackBar.TabIndex = 0
+        Me.PotenciaNuevaTrackBar.Value = 20
         '
         'OpenFileDialog1
         '
@@ -654,9 +654,9 @@ Partial Class Main
         Me.ParametrosNuevosGroupBox.ResumeLayout(False)
         Me.ParametrosNuevosGroupBox.PerformLayout()
         CType(Me.RegeneracionNuevaTrackBar, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.VelocidadNuevaTrackBAr, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.VelocidadNuevaTrackBar, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.EmbragueNuevoTrackBar, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PotenciaNuevaTRackBar, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PotenciaNuevaTrackBar, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -59,12 +59,12 @@ Partial Public Class Main
                 ' 30 to 100 and regen 0 to 20.
                 If (dato(6) >= PARMaxMotorCurrentMin And dato(6) <= PARMaxMotorCurrentMax) Then
                     PARMaxMotorCurrentNew = dato(6)
-                    PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentNew
+                    PotenciaNuevaTrackBar.Value = PARMaxMotorCurrentNew
                 Else
                     ' On an out-of-range value only the slider falls back to its minimum, and
                     ' PARMaxMotorCurrentNew keeps what it held before. The other three parameters
                     ' behave the same way.
-                    PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentMin
+                    PotenciaNuevaTrackBar.Value = PARMaxMotorCurrentMin
                     ' With Option Compare Text this match ignores case. Any other Languaje value
                     ' shows no message at all.
                     Select Case My.Settings.Languaje
@@ -91,9 +91,9 @@ Partial Public Class Main
 
                 If (dato(8) >= PARMaxMotorSpeedMin And dato(8) <= PARMaxMotorSpeedMax) Then
                     PARMaxMotorSpeedNew = dato(8)
-                    VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedNew
+                    VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedNew
                 Else
-                    VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedMin
+                    VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedMin
                     Select Case My.Settings.Languaje
                         Case "es-ES"
                             MessageBox.Show("Parámetro de velocidad fuera de rango")

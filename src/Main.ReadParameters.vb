@@ -18,7 +18,7 @@ Partial Public Class Main
     Private Function LeerParametros() As Integer
         Dim iBytesRead As Integer
         Dim iNumBytesOutput As Integer
-        Dim bTmarReceptionOut As Boolean
+        Dim bWaitingReply As Boolean
         Dim iSelector As Integer = 0
         ' 33 bytes, more than the longest reply (19 bytes) read into it.
         Dim bFrameBuffer As Byte() = New Byte(32) {}
@@ -44,10 +44,10 @@ L0:
                     Return COMPortWriteError
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -58,7 +58,7 @@ L0:
                     If iBytesRead = 6 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -96,10 +96,10 @@ L0:
 
                 Sleep(DelayTime)
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -111,7 +111,7 @@ L0:
                         Try
 
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -238,11 +238,11 @@ L0:
                         End If
                     End Try
 
-                    bTmarReceptionOut = True
+                    bWaitingReply = True
                     TimeOutTimer.Start()
                     TimeOutTimer.Enabled = True
 
-                    While bTmarReceptionOut
+                    While bWaitingReply
 
                         ' _bTimeOut is cleared before leaving so the next wait does not end at
                         ' once. After a timeout the next accepted port is tried, and only the last
@@ -265,7 +265,7 @@ L0:
                             Try
 
                                 spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                                bTmarReceptionOut = False
+                                bWaitingReply = False
                                 TimeOutTimer.Enabled = False
                             Catch ex As Exception
                                 Return COMPortReadError  'errror reading -- Error llegint del port serie
@@ -300,10 +300,10 @@ L0:
                     Return COMPortWriteError 'error al enviar per port sèrie
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -315,7 +315,7 @@ L0:
                         Try
 
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError  'errror reading -- Error llegint del port serie
@@ -351,10 +351,10 @@ L0:
 
                 Sleep(DelayTime)
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -371,7 +371,7 @@ L0:
                         Try
 
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -434,10 +434,10 @@ L0:
                 Return COMPortWriteError
             End Try
 
-            bTmarReceptionOut = True
+            bWaitingReply = True
             TimeOutTimer.Enabled = True
 
-            While bTmarReceptionOut
+            While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -452,7 +452,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -516,10 +516,10 @@ L0:
                     Return COMPortWriteError
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -532,7 +532,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
 
                         Catch ex As Exception
@@ -581,10 +581,10 @@ L0:
                     Return COMPortWriteError
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -597,7 +597,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -641,10 +641,10 @@ L0:
                     Return COMPortWriteError
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -657,7 +657,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -699,10 +699,10 @@ L0:
                     Return COMPortWriteError
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -715,7 +715,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -757,10 +757,10 @@ L0:
                     Return COMPortWriteError
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -773,7 +773,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -817,10 +817,10 @@ L0:
                     Return COMPortWriteError
                 End Try
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -833,7 +833,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
                         Catch ex As Exception
                             Return COMPortReadError
@@ -845,8 +845,8 @@ L0:
 
                 If iCheckSumResult = 1 Then
 
-                    ' PARMAxBatteryCurrent is offset 0x64 (0x60 + 6 - 2).
-                    PARMAxBatteryCurrent = bFrameBuffer(6)
+                    ' PARMaxBatteryCurrent is offset 0x64 (0x60 + 6 - 2).
+                    PARMaxBatteryCurrent = bFrameBuffer(6)
 
                     For iCounter = 0 To 15
                         iParametersArray(iPointerIndex) = bFrameBuffer(2 + iCounter)
@@ -881,10 +881,10 @@ L0:
                 End Try
 
 
-                bTmarReceptionOut = True
+                bWaitingReply = True
                 TimeOutTimer.Enabled = True
 
-                While bTmarReceptionOut
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
@@ -897,7 +897,7 @@ L0:
                     If iBytesRead = 19 Then
                         Try
                             spSerialPort.Read(bFrameBuffer, 0, iBytesRead)
-                            bTmarReceptionOut = False
+                            bWaitingReply = False
                             TimeOutTimer.Enabled = False
 
                         Catch ex As Exception
@@ -980,11 +980,11 @@ L0:
         Return Convert.ToByte(iCheckSumResult)
 
     End Function
-    Private Sub PotenciaNuevaTRackBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PotenciaNuevaTRackBar.ValueChanged
+    Private Sub PotenciaNuevaTrackBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PotenciaNuevaTrackBar.ValueChanged
         ' The slider value is stored in a Byte, so a value above 255 throws OverflowException;
         ' slider maxima must stay at 255 or below.
-        PARMaxMotorCurrentNew = PotenciaNuevaTRackBar.Value
-        NewPowerValueLabel.Text = PotenciaNuevaTRackBar.Value.ToString & " %"
+        PARMaxMotorCurrentNew = PotenciaNuevaTrackBar.Value
+        NewPowerValueLabel.Text = PotenciaNuevaTrackBar.Value.ToString & " %"
     End Sub
 
     Private Sub EmbragueNuevoTrackBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmbragueNuevoTrackBar.ValueChanged
@@ -993,10 +993,10 @@ L0:
         NewRampValueLabel.Text = Math.Round(EmbragueNuevoTrackBar.Value / 2).ToString & " %"
     End Sub
 
-    Private Sub VelocidadNuevaTrackBAr_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VelocidadNuevaTrackBAr.ValueChanged
+    Private Sub VelocidadNuevaTrackBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VelocidadNuevaTrackBar.ValueChanged
 
-        PARMaxMotorSpeedNew = VelocidadNuevaTrackBAr.Value
-        NewSpeedValueLabel.Text = VelocidadNuevaTrackBAr.Value.ToString & " %"
+        PARMaxMotorSpeedNew = VelocidadNuevaTrackBar.Value
+        NewSpeedValueLabel.Text = VelocidadNuevaTrackBar.Value.ToString & " %"
     End Sub
 
     Private Sub RegeneracionNuevaTrackBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RegeneracionNuevaTrackBar.ValueChanged

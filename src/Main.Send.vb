@@ -33,11 +33,11 @@ Partial Public Class Main
     ''' <remarks></remarks>
     Private Sub Escribir()
         'Define local variables
-        Dim intOperationResult As Integer
+        Dim intWriteResult As Integer
         ' Integers start at 0, so a skipped write or read counts as success when results are
         ' checked.
-        Dim intOperationResult2 As Integer
-        Dim intOperationResult3 As Integer
+        Dim intPostReadResult As Integer
+        Dim intPreReadResult As Integer
         Dim i As Integer
 
         ' The wait form is updated and refreshed here because the serial calls below block the UI
@@ -48,14 +48,14 @@ Partial Public Class Main
         Wait.Refresh()
         'Do a PRE-write read operation. 
         'This will determine which is the connected model, check if data acquisition is ongoing and save current parameter values
-        intOperationResult3 = LeerParametros()
+        intPreReadResult = LeerParametros()
         'Copy detected model for read process on a temporary constant. We will compare it after the write process with the detected model
         iModeloDetectadoEscritura = iModeloDetectado
         'Compare the model detected on the read operation with the model detected before writing. If they are different, indicate that currently adjusted parameters are from a different model
-        If intOperationResult3 <> 0 Or (iModeloDetectadoLectura <> iModeloDetectadoEscritura) Then
+        If intPreReadResult <> 0 Or (iModeloDetectadoLectura <> iModeloDetectadoEscritura) Then
             ' A failed pre-write read or a model change since the last read stops the write. No
             ' parameter is sent, and the read's error, or else error 12, is reported.
-            If intOperationResult3 = 0 Then intOperationResult3 = COMPortModelMismatch
+            If intPreReadResult = 0 Then intPreReadResult = COMPortModelMismatch
         Else
             'Do write operations
             'Set write structure to device
@@ -63,8 +63,8 @@ Partial Public Class Main
                 'Set the write structure: masked values are taken from the read structure,
                 'the others from the iParametersArray value
                 If KBSWriteStruct.GetMask(i) Then
-                    ' Masked indices keep the value just read from the controller, so the write
-                    ' does not change them.
+                    ' Masked indices take their value from KBSReadStruct, which no read fills, so
+                    ' the write sets them to its default table.
                     KBSWriteStruct.SetParameter(i, KBSReadStruct.GetParameter(i))
                 Else
                     ' Unmasked indices take their value from iParametersArray, so it must hold at
@@ -94,9 +94,9 @@ Partial Public Class Main
             End If
 
             ' write calculated model's array data to the device
-            intOperationResult = EscribirParametros()
+            intWriteResult = EscribirParametros()
             'Perform a POST-write read, in order to verify that the data has been actually stored.
-            intOperationResult2 = LeerParametros()
+            intPostReadResult = LeerParametros()
         End If
         'Hide "wait" form
         Wait.Hide()
@@ -104,18 +104,18 @@ Partial Public Class Main
         If spSerialPort.IsOpen Then spSerialPort.Close()
         'If serial port actions have failed, show the operation which cause the failure
         '12 indicates a mismatch on the reading of the pc parameters and the write operation
-        If intOperationResult <> 0 Or intOperationResult2 <> 0 Or intOperationResult3 <> 0 Then
+        If intWriteResult <> 0 Or intPostReadResult <> 0 Or intPreReadResult <> 0 Then
             ' Error precedence is the write result first, then the post-write read, then the
             ' pre-write read or the model mismatch. When the write is stopped the first two stay
             ' at their default of 0, so the pre-write read's code or 12 is the one shown.
-            Dim intErrorCode As Integer = intOperationResult
-            If intErrorCode = 0 Then intErrorCode = intOperationResult2
-            If intErrorCode = 0 Then intErrorCode = intOperationResult3
+            Dim intErrorCode As Integer = intWriteResult
+            If intErrorCode = 0 Then intErrorCode = intPostReadResult
+            If intErrorCode = 0 Then intErrorCode = intPreReadResult
             MessageBox.Show(COMPortErrorDecode(intErrorCode))
             ' The model label is cleared on any failure, so no model is shown for unverified
             ' parameters.
             ModelLabel.Text = ""
-        ElseIf intOperationResult = 0 And intOperationResult2 = 0 And intOperationResult3 = 0 Then
+        ElseIf intWriteResult = 0 And intPostReadResult = 0 And intPreReadResult = 0 Then
             'All operations - read and write - have completed successfully
             'Set TrackBar values
             Dim ValueOutOfBounds As Boolean = False

@@ -10,7 +10,7 @@ Partial Public Class Main
     ''' matters: the warning and port setup come before the read, and the UI is enabled only after
     ''' reading and translating have finished.
     ''' </summary>
-    Private Sub Principal_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub Main_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Iniciar la app
         StartApp()
 

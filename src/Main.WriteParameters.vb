@@ -843,7 +843,7 @@ Partial Public Class Main
     ''' The trackbar and its label both show the power help, so hovering over either gives the same
     ''' text.
     ''' </summary>
-    Private Sub PotenciaNuevaTRackBar_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PotenciaNuevaTRackBar.MouseEnter
+    Private Sub PotenciaNuevaTrackBar_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PotenciaNuevaTrackBar.MouseEnter
         HelpPotencia()
     End Sub
 

@@ -118,7 +118,7 @@ Partial Public Class Main
     Private PARRegen As Byte
     Private PARMaxThrottleRate As Byte
     Private PARMaxMotorSpeed As Byte
-    Private PARMAxBatteryCurrent As Byte
+    Private PARMaxBatteryCurrent As Byte
 
     Private PARMaxMotorCurrentNew As Byte
     Private PARRegenNew As Byte
@@ -188,13 +188,13 @@ Partial Public Class Main
     Friend WithEvents NewSpeedValueLabel As System.Windows.Forms.Label
     Friend WithEvents VelocidadNuevaLabel As System.Windows.Forms.Label
     Friend WithEvents NewRampValueLabel As System.Windows.Forms.Label
-    Friend WithEvents EmbraueNuevoLabel As System.Windows.Forms.Label
+    Friend WithEvents EmbragueNuevoLabel As System.Windows.Forms.Label
     Friend WithEvents NewPowerValueLabel As System.Windows.Forms.Label
     Friend WithEvents PotenciaNuevaLabel As System.Windows.Forms.Label
     Friend WithEvents RegeneracionNuevaTrackBar As System.Windows.Forms.TrackBar
-    Friend WithEvents VelocidadNuevaTrackBAr As System.Windows.Forms.TrackBar
+    Friend WithEvents VelocidadNuevaTrackBar As System.Windows.Forms.TrackBar
     Friend WithEvents EmbragueNuevoTrackBar As System.Windows.Forms.TrackBar
-    Friend WithEvents PotenciaNuevaTRackBar As System.Windows.Forms.TrackBar
+    Friend WithEvents PotenciaNuevaTrackBar As System.Windows.Forms.TrackBar
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents EnglishLabel As System.Windows.Forms.Label

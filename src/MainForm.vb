@@ -123,11 +123,11 @@ Partial Public Class Main
         HelpRampa()
     End Sub
 
-    Private Sub EmbraueNuevoLabel_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmbraueNuevoLabel.MouseEnter
+    Private Sub EmbragueNuevoLabel_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmbragueNuevoLabel.MouseEnter
         HelpRampa()
     End Sub
 
-    Private Sub VelocidadNuevaTrackBAr_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles VelocidadNuevaTrackBAr.MouseEnter
+    Private Sub VelocidadNuevaTrackBar_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles VelocidadNuevaTrackBar.MouseEnter
         HelpSpeed()
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class Main
     Private Sub RegeneracionNuevaLabel_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RegeneracionNuevaLabel.MouseEnter
         HelpRegen()
     End Sub
-    Private Sub PotenciaNuevaTRackBar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PotenciaNuevaTRackBar.MouseLeave
+    Private Sub PotenciaNuevaTrackBar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PotenciaNuevaTrackBar.MouseLeave
         HelpGeneral()
     End Sub
 
@@ -154,14 +154,14 @@ Partial Public Class Main
         HelpGeneral()
     End Sub
 
-    Private Sub EmbraueNuevoLabel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmbraueNuevoLabel.MouseLeave
+    Private Sub EmbragueNuevoLabel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmbragueNuevoLabel.MouseLeave
         HelpGeneral()
     End Sub
     Private Sub VelocidadNuevaLabel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles VelocidadNuevaLabel.MouseLeave
         HelpGeneral()
     End Sub
 
-    Private Sub VelocidadNuevaTrackBAr_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles VelocidadNuevaTrackBAr.MouseLeave
+    Private Sub VelocidadNuevaTrackBar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles VelocidadNuevaTrackBar.MouseLeave
         HelpGeneral()
     End Sub
     Private Sub RegeneracionNuevaTrackBar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles RegeneracionNuevaTrackBar.MouseLeave
@@ -188,14 +188,14 @@ Partial Public Class Main
 
         ' Each field is assigned before its TrackBar, so the field and the control hold the same
         ' value afterwards.
-        PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentNew
+        PotenciaNuevaTrackBar.Value = PARMaxMotorCurrentNew
         NewPowerValueLabel.Text = PARMaxMotorCurrentNew.ToString & " %"
         EmbragueNuevoTrackBar.Value = PARMaxThrottleRateNew
         ' The throttle label shows half the stored value. "/" always divides in Double, and
         ' Math.Round rounds halves to even: 50 gives 25 %, 25 gives 12 % (12.5 rounds down), 10
         ' gives 5 %.
         NewRampValueLabel.Text = (Math.Round(PARMaxThrottleRateNew / 2)).ToString & " %"
-        VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedNew
+        VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedNew
         NewSpeedValueLabel.Text = PARMaxMotorSpeedNew.ToString & " %"
         RegeneracionNuevaTrackBar.Value = PARRegenNew
         NewRegenValueLabel.Text = PARRegenNew.ToString & " %"
@@ -211,11 +211,11 @@ Partial Public Class Main
         PARMaxThrottleRateNew = 25
         PARRegenNew = 10
 
-        PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentNew
+        PotenciaNuevaTrackBar.Value = PARMaxMotorCurrentNew
         NewPowerValueLabel.Text = PARMaxMotorCurrentNew.ToString & " %"
         EmbragueNuevoTrackBar.Value = PARMaxThrottleRateNew
         NewRampValueLabel.Text = (Math.Round(PARMaxThrottleRateNew / 2)).ToString & " %"
-        VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedNew
+        VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedNew
         NewSpeedValueLabel.Text = PARMaxMotorSpeedNew.ToString & " %"
         RegeneracionNuevaTrackBar.Value = PARRegenNew
         NewRegenValueLabel.Text = PARRegenNew.ToString & " %"
@@ -231,11 +231,11 @@ Partial Public Class Main
         PARMaxThrottleRateNew = 10
         PARRegenNew = 10
 
-        PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentNew
+        PotenciaNuevaTrackBar.Value = PARMaxMotorCurrentNew
         NewPowerValueLabel.Text = PARMaxMotorCurrentNew.ToString & " %"
         EmbragueNuevoTrackBar.Value = PARMaxThrottleRateNew
         NewRampValueLabel.Text = (Math.Round(PARMaxThrottleRateNew / 2)).ToString & " %"
-        VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedNew
+        VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedNew
         NewSpeedValueLabel.Text = PARMaxMotorSpeedNew.ToString & " %"
         RegeneracionNuevaTrackBar.Value = PARRegenNew
         NewRegenValueLabel.Text = PARRegenNew.ToString & " %"
@@ -560,12 +560,12 @@ Partial Public Class Main
         PARRegenNew = PARRegen
 
 
-        PotenciaNuevaTRackBar.Value = PARMaxMotorCurrentNew
+        PotenciaNuevaTrackBar.Value = PARMaxMotorCurrentNew
         NewPowerValueLabel.Text = PARMaxMotorCurrentNew.ToString & " %"
         EmbragueNuevoTrackBar.Value = PARMaxThrottleRateNew
         ' Same halving as the presets: a stored throttle value of 30 shows as "15 %".
         NewRampValueLabel.Text = (Math.Round(PARMaxThrottleRateNew / 2)).ToString & " %"
-        VelocidadNuevaTrackBAr.Value = PARMaxMotorSpeedNew
+        VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedNew
         NewSpeedValueLabel.Text = PARMaxMotorSpeedNew.ToString & " %"
         RegeneracionNuevaTrackBar.Value = PARRegenNew
         NewRegenValueLabel.Text = PARRegenNew.ToString & " %"
@@ -641,7 +641,7 @@ Partial Public Class Main
                 PowerLabel.Text = "Potencia"
                 PotenciaNuevaLabel.Text = "Potencia"
                 EmbragueLabel.Text = "Respuesta acelerador"
-                EmbraueNuevoLabel.Text = "Respuesta acelerador"
+                EmbragueNuevoLabel.Text = "Respuesta acelerador"
                 VelocidadLabel.Text = "Velocidad"
                 VelocidadNuevaLabel.Text = "Velocidad"
                 Label2.Text = "CONFIGURACIONES:"
@@ -661,7 +661,7 @@ Partial Public Class Main
                 PowerLabel.Text = "Power"
                 PotenciaNuevaLabel.Text = "Power"
                 EmbragueLabel.Text = "Throttle response"
-                EmbraueNuevoLabel.Text = "Throttle response"
+                EmbragueNuevoLabel.Text = "Throttle response"
                 VelocidadLabel.Text = "Speed"
                 VelocidadNuevaLabel.Text = "Speed"
                 Label2.Text = "QUICK SETTINGS:"

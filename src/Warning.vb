@@ -88,17 +88,17 @@ Public Class Warning
     ''' <summary>
     ''' Applies the saved language when the form first appears.
     ''' </summary>
-    Private Sub First_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub Warning_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Translate()
     End Sub
 
-    Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
+    Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
         ' When the form is shown with ShowDialog, setting DialogResult closes it and returns OK to
         ' the caller.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
-    Private Sub NO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 

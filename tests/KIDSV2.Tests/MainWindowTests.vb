@@ -24,7 +24,7 @@ Public Class MainWindowTests
     Public Sub NewSettingsSlidersShowTheirValue()
         User.Run(Sub(u)
                      u.Start()
-                     CType(u.Find("PotenciaNuevaTRackBar"), TrackBar).Value = 60
+                     CType(u.Find("PotenciaNuevaTrackBar"), TrackBar).Value = 60
                      CType(u.Find("EmbragueNuevoTrackBar"), TrackBar).Value = 30
                      Assert.Equal({"60 %", "15 %"}, NewSettings(u).Take(2))
                  End Sub)
@@ -106,9 +106,9 @@ Public Class MainWindowTests
     Public Sub HoveringASettingShowsItsHelp()
         User.Run(Sub(u)
                      u.Start()
-                     u.Hover("PotenciaNuevaTRackBar")
+                     u.Hover("PotenciaNuevaTrackBar")
                      Assert.Equal("Power developed by the motor. Increase the value to get more power.", u.Text("HelpTextBox"))
-                     u.Leave("PotenciaNuevaTRackBar")
+                     u.Leave("PotenciaNuevaTrackBar")
                      u.Hover("MAP3Label")
                      Assert.Equal("Default settings group 3", u.Text("HelpTextBox"))
                      u.Leave("MAP3Label")
