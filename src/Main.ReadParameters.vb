@@ -343,11 +343,11 @@ L0:
 
                 iNumBytesOutput = 3
 
-            Try
-                spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
-            Catch ex As Exception
-                Return COMPortWriteError
-            End Try
+                Try
+                    spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
+                Catch ex As Exception
+                    Return COMPortWriteError
+                End Try
 
                 Sleep(DelayTime)
 
@@ -380,35 +380,35 @@ L0:
                 End While
                 iCheckSumResult = CheckSum(bFrameBuffer, iBytesRead)
 
-            If iCheckSumResult = 1 Then
-                ComArray(0) = bFrameBuffer(2)
-                ComArray(1) = bFrameBuffer(3)
-                ComArray(2) = bFrameBuffer(4)
-                ComArray(3) = bFrameBuffer(5)
-                ComArray(4) = bFrameBuffer(6)
-                ComArray(5) = bFrameBuffer(7)
-                ComArray(6) = bFrameBuffer(8)
-                ComArray(7) = bFrameBuffer(9)
-                iModeloDetectado = 0
-                ' ComArray(6) is bFrameBuffer(8), compared with an ASCII digit: '5' selects model
-                ' 2 and '7' model 3. Anything else leaves model 1, which step 3 must resolve from
-                ' the stored parameters.
-                If ComArray(6) = Convert.ToByte(KIDS10ID) Then
-                    iModeloDetectado = 2
-                    iSelector = iSelector + 1
-                    Goto L0
-                ElseIf ComArray(6) = Convert.ToByte(KIDS12ID) Then
-                    iModeloDetectado = 3
-                    iSelector = iSelector + 1
-                    Goto L0
+                If iCheckSumResult = 1 Then
+                    ComArray(0) = bFrameBuffer(2)
+                    ComArray(1) = bFrameBuffer(3)
+                    ComArray(2) = bFrameBuffer(4)
+                    ComArray(3) = bFrameBuffer(5)
+                    ComArray(4) = bFrameBuffer(6)
+                    ComArray(5) = bFrameBuffer(7)
+                    ComArray(6) = bFrameBuffer(8)
+                    ComArray(7) = bFrameBuffer(9)
+                    iModeloDetectado = 0
+                    ' ComArray(6) is bFrameBuffer(8), compared with an ASCII digit: '5' selects model
+                    ' 2 and '7' model 3. Anything else leaves model 1, which step 3 must resolve from
+                    ' the stored parameters.
+                    If ComArray(6) = Convert.ToByte(KIDS10ID) Then
+                        iModeloDetectado = 2
+                        iSelector = iSelector + 1
+                        Goto L0
+                    ElseIf ComArray(6) = Convert.ToByte(KIDS12ID) Then
+                        iModeloDetectado = 3
+                        iSelector = iSelector + 1
+                        Goto L0
+                    Else
+                        iModeloDetectado = 1
+                        iSelector = iSelector + 1
+                        Goto L0
+                    End If
                 Else
-                    iModeloDetectado = 1
-                    iSelector = iSelector + 1
-                    Goto L0
+                    Return COMPortCheckSumError
                 End If
-            Else
-                Return COMPortCheckSumError
-            End If
 
 
 
@@ -428,16 +428,16 @@ L0:
 
                 iNumBytesOutput = 6
 
-            Try
-                spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
-            Catch ex As Exception
-                Return COMPortWriteError
-            End Try
+                Try
+                    spSerialPort.Write(bFrameBuffer, 0, iNumBytesOutput)
+                Catch ex As Exception
+                    Return COMPortWriteError
+                End Try
 
-            bWaitingReply = True
-            TimeOutTimer.Enabled = True
+                bWaitingReply = True
+                TimeOutTimer.Enabled = True
 
-            While bWaitingReply
+                While bWaitingReply
 
                     If _bTimeOut Then
                         _bTimeOut = False
