@@ -232,7 +232,7 @@ Partial Class Main
         Me.UploadLabel.Location = New System.Drawing.Point(451, 139)
         Me.UploadLabel.Name = "UploadLabel"
         Me.UploadLabel.Size = New System.Drawing.Size(115, 32)
-        Me.UploadLabel.TabIndex = PARMaxMotorSpeedMin
+        Me.UploadLabel.TabIndex = 30
         Me.UploadLabel.Text = " READ  "
         Me.UploadLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.UploadLabel.Visible = False
@@ -368,11 +368,11 @@ Partial Class Main
         Me.VelocidadTrackBar.Enabled = False
         Me.VelocidadTrackBar.Location = New System.Drawing.Point(114, 135)
         Me.VelocidadTrackBar.Maximum = 100
-        Me.VelocidadTrackBar.Minimum = PARMaxMotorSpeedMin
+        Me.VelocidadTrackBar.Minimum = 30
         Me.VelocidadTrackBar.Name = "VelocidadTrackBar"
         Me.VelocidadTrackBar.Size = New System.Drawing.Size(274, 45)
         Me.VelocidadTrackBar.TabIndex = 0
-        Me.VelocidadTrackBar.Value = PARMaxMotorSpeedMin
+        Me.VelocidadTrackBar.Value = 30
         '
         'EmbragueTrackBar
         '
@@ -525,11 +525,11 @@ Partial Class Main
         Me.VelocidadNuevaTrackBar.BackColor = System.Drawing.Color.White
         Me.VelocidadNuevaTrackBar.Location = New System.Drawing.Point(114, 135)
         Me.VelocidadNuevaTrackBar.Maximum = 100
-        Me.VelocidadNuevaTrackBar.Minimum = PARMaxMotorSpeedMin
+        Me.VelocidadNuevaTrackBar.Minimum = 30
         Me.VelocidadNuevaTrackBar.Name = "VelocidadNuevaTrackBar"
         Me.VelocidadNuevaTrackBar.Size = New System.Drawing.Size(271, 45)
         Me.VelocidadNuevaTrackBar.TabIndex = 0
-        Me.VelocidadNuevaTrackBar.Value = PARMaxMotorSpeedMin
+        Me.VelocidadNuevaTrackBar.Value = 30
         '
         'EmbragueNuevoTrackBar
         '
@@ -568,7 +568,7 @@ Partial Class Main
         Me.EnglishLabel.BackColor = System.Drawing.Color.Transparent
         Me.EnglishLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Bold)
         Me.EnglishLabel.ForeColor = System.Drawing.Color.White
-        Me.EnglishLabel.Location = New System.Drawing.Point(PARMaxMotorSpeedMin, 686)
+        Me.EnglishLabel.Location = New System.Drawing.Point(30, 686)
         Me.EnglishLabel.Name = "EnglishLabel"
         Me.EnglishLabel.Size = New System.Drawing.Size(54, 31)
         Me.EnglishLabel.TabIndex = 36
@@ -592,7 +592,7 @@ Partial Class Main
         Me.VbatLabel.BackColor = System.Drawing.Color.Transparent
         Me.VbatLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Bold)
         Me.VbatLabel.ForeColor = System.Drawing.Color.White
-        Me.VbatLabel.Location = New System.Drawing.Point(PARMaxMotorSpeedMin, 611)
+        Me.VbatLabel.Location = New System.Drawing.Point(30, 611)
         Me.VbatLabel.Name = "VbatLabel"
         Me.VbatLabel.Size = New System.Drawing.Size(89, 31)
         Me.VbatLabel.TabIndex = 37
